@@ -104,7 +104,7 @@ Partial Class DisplaySystem_TVRooms
 
 #Region "Button Events"
 
-    Protected Sub btSave_Click(sender As Object, e As System.EventArgs) Handles btSave.Click
+    Protected Sub btSave_Click(sender As Object, e As System.EventArgs) Handles btSave.Click, BtnSaveNew.Click
 
         Try
             Dim _duplicateCount As Integer

@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="TVRooms.aspx.vb" Inherits="DisplaySystem_TVRooms" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="TVRooms.aspx.vb" Inherits="DisplaySystem_TVRooms" %>
 
 <!DOCTYPE html>
 
