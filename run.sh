@@ -14,7 +14,7 @@ SQL
 site=src db=tvrooms http=8080 fcgi=9000
 if [ "$1" = test ]; then
     site=$(mktemp -d) db=tvrooms_test http=8081 fcgi=9001
-    cp -rL src/. "$site"
+    cp -rL src/. "$site" && rm -rf "$site/App_Data"
     sed -i "s/Database=tvrooms/Database=$db/" "$site/web.config"
     su postgres -c "dropdb --if-exists $db"
 fi
@@ -24,7 +24,7 @@ conf=/tmp/tvrooms-nginx-$http.conf
 sed "s/8080/$http/g; s/9000/$fcgi/g" nginx.conf > $conf
 fastcgi-mono-server4 /applications=/:"$(realpath $site)" /socket=tcp:127.0.0.1:$fcgi & fcgi_pid=$!
 nginx -p "$PWD" -c $conf
-trap 'nginx -p "$PWD" -c $conf -s stop; kill $fcgi_pid' EXIT
+trap 'nginx -p "$PWD" -c $conf -s stop 2>/dev/null; kill $fcgi_pid' EXIT
 for i in $(seq 60); do curl -sf -o /dev/null http://127.0.0.1:$http/Login.aspx && break; sleep 2; done
 if [ "$1" = test ]; then
     SITE_URL=http://127.0.0.1:$http SITE_DIR=$site dotnet test tests -nologo

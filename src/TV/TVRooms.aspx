@@ -14,6 +14,10 @@
     <link href="../css/NSStyle.css" rel="stylesheet" type="text/css" />
     <link href="../CSS/jquery-DT-pagination.css" rel="stylesheet" type="text/css" />
     <link href="../CSS/Store.css" rel="stylesheet" type="text/css" />
+    <script src="../jqueryui/jquery/jquery.min.js" type="text/javascript"></script>
+    <script src="../jqueryui/jquery-ui/jquery-ui.min.js" type="text/javascript"></script>
+    <script src="../jqueryui/jquery-datatables/jquery.dataTables.min.js" type="text/javascript"></script>
+    <script src="TVRooms.js" type="text/javascript"></script>
 </head>
 <body>
     <form id="form1" runat="server">
