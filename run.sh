@@ -29,6 +29,6 @@ for i in $(seq 60); do curl -sf -o /dev/null http://127.0.0.1:$http/Login.aspx &
 if [ "$1" = test ]; then
     SITE_URL=http://127.0.0.1:$http SITE_DIR=$site dotnet test tests -nologo
 else
-    echo "Open http://127.0.0.1:$http/Login.aspx and sign in as user ADMIN, hospital H01."
+    echo "Open http://127.0.0.1:$http/TV/TVRooms.aspx and sign in as user ADMIN, hospital H01."
     wait $fcgi_pid
 fi
