@@ -21,14 +21,13 @@ Namespace Cylaza.Sysatro.CAS.Core
 
         ' Adds the room when TrnSlNo is 0, else updates the room of that number.
         Public Function SaveTVConsultingRooms(ByVal room As TVConsultingRooms) As Boolean
-            With room
-                If .TrnSlNo = 0 Then
-                    Return Execute("INSERT INTO tv_rooms (mh_code, trc_type, trc_displayname, trc_desc, trc_status, user_code, trd_edit_date) " &
-                                   "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)", .MhCode, .TrcType, .TrcDisplayName, .TrcDesc, .TrcStatus, .UserCode, .TrdEditDate) = 1
-                End If
-                Return Execute("UPDATE tv_rooms SET mh_code = @p0, trc_type = @p1, trc_displayname = @p2, trc_desc = @p3, trc_status = @p4, " &
-                               "user_code = @p5, trd_edit_date = @p6 WHERE trn_slno = @p7", .MhCode, .TrcType, .TrcDisplayName, .TrcDesc, .TrcStatus, .UserCode, .TrdEditDate, .TrnSlNo) = 1
-            End With
+            Dim values() As Object = {room.MhCode, room.TrcType, room.TrcDisplayName, room.TrcDesc, room.TrcStatus, room.UserCode, room.TrdEditDate, room.TrnSlNo}
+            If room.TrnSlNo = 0 Then
+                Return Execute("INSERT INTO tv_rooms (mh_code, trc_type, trc_displayname, trc_desc, trc_status, user_code, trd_edit_date) " &
+                               "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)", values.Take(7).ToArray()) = 1
+            End If
+            Return Execute("UPDATE tv_rooms SET mh_code = @p0, trc_type = @p1, trc_displayname = @p2, trc_desc = @p3, trc_status = @p4, " &
+                           "user_code = @p5, trd_edit_date = @p6 WHERE trn_slno = @p7", values) = 1
         End Function
 
         Public Function DeleteTVConsultingRooms(ByVal trnSlNo As String, ByVal hoCode As String, ByVal userCode As String) As Boolean
