@@ -28,14 +28,14 @@ Partial Class DisplaySystem_TVRooms
 
         Try
             Dim dtRooms As DataTable = _TVDisplaySystemBLL.GetTVConsultingRooms(Session("HoCode"), "", "", "")
-            If IsNothing(dtRooms) Or dtRooms.Rows.Count <= 0 Then
+            If IsNothing(dtRooms) OrElse dtRooms.Rows.Count <= 0 Then
                 DivViewRooms.Visible = False
                 divAddRoom.Visible = True
                 DivNoContent.Visible = True
                 RptView.DataSource = Nothing
                 RptView.DataBind()
             End If
-            If Not IsNothing(dtRooms) And dtRooms.Rows.Count > 0 Then
+            If Not IsNothing(dtRooms) AndAlso dtRooms.Rows.Count > 0 Then
                 DivViewRooms.Visible = True
                 divAddRoom.Visible = True
                 DivNoContent.Visible = False
@@ -153,6 +153,7 @@ Partial Class DisplaySystem_TVRooms
 
         Catch ex As Exception
             Dim _GenFun As New GenFunction
+            _GenFun.RunScript(Me, "ShowError('Error','Error on saving.');", True)
             _GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
     End Sub
@@ -172,7 +173,7 @@ Partial Class DisplaySystem_TVRooms
                 divBackground.Visible = True
                 divRoomsEntry.Visible = True
                 Dim dtRooms As DataTable = _TVDisplaySystemBLL.GetTVConsultingRooms(Session("HoCode"), e.CommandArgument.ToString, "", "")
-                If Not IsNothing(dtRooms) And dtRooms.Rows.Count > 0 Then
+                If Not IsNothing(dtRooms) AndAlso dtRooms.Rows.Count > 0 Then
                     FillClinic()
                     hdnTrnSlNo.Value = e.CommandArgument.ToString
                     ddlClinic.SelectedValue = dtRooms.Rows(0)("MH_CODE")

@@ -135,11 +135,11 @@ Public Class TVRoomsTests
     End Sub
 
     <Fact>
-    Public Sub SaveError_GoesToLogFile()
+    Public Sub SaveError_ShowsErrorAndGoesToLogFile()
         Dim b As New Browser
         b.SignIn()
         Dim name As String = New String("x"c, 31) & Guid.NewGuid().ToString("N")
-        AddRoom(b, name)
+        Assert.Contains("ShowError('Error','Error on saving.');", AddRoom(b, name))
         Dim log As String = File.ReadAllText(Path.Combine(Environment.GetEnvironmentVariable("SITE_DIR"), "App_Data", "error.log"))
         Assert.Contains("Method : btSave_Click , Exception: 22001: value too long", log)
     End Sub
