@@ -137,9 +137,9 @@ Partial Class DisplaySystem_TVRooms
                 _GenFun.RunScript(Me, "ShowError('Warning','Unable to Save,Room Duplicated.');", False)
                 Exit Sub
             End If
-            Dim GetGroupMed As String = ""
-            GetGroupMed = _TVDisplaySystemBLL.SaveTVConsultingRooms(_TVConsultingRooms)
-            If GetGroupMed Then
+            Dim isSaved As Boolean
+            isSaved = _TVDisplaySystemBLL.SaveTVConsultingRooms(_TVConsultingRooms)
+            If isSaved Then
                 ClearAll()
                 _GenFun.RunScript(Me, "ShowError('Info','Data saved successfully.');", False)
                 divBackground.Visible = False
@@ -213,10 +213,10 @@ Partial Class DisplaySystem_TVRooms
     End Sub
 
     Protected Sub btnDelete_ServerClick(sender As Object, e As System.EventArgs) Handles btnDelete.ServerClick
-        Dim strResult As String = ""
+        Dim isDeleted As Boolean
         Try
-            strResult = _TVDisplaySystemBLL.DeleteTVConsultingRooms(hdnTrnSlNo.Value.Trim, hdnHoCode.Value, Session("UserCode"))
-            If strResult Then
+            isDeleted = _TVDisplaySystemBLL.DeleteTVConsultingRooms(hdnTrnSlNo.Value.Trim, hdnHoCode.Value, Session("UserCode"))
+            If isDeleted Then
                 _GenFun.RunScript(Me, "  $('.ui-icon-closethick').trigger('click');", True)
                 _GenFun.RunScript(Me, "ShowError('Info','Room deleted successfully');", False)
                 FillRoomRepeater()
