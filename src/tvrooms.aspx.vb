@@ -39,14 +39,12 @@ Partial Class DisplaySystem_TVRooms
                 DivViewRooms.Visible = True
                 divAddRoom.Visible = True
                 DivNoContent.Visible = False
-                Dim tempView As DataView = dtRooms.DefaultView
-                tempView.Sort = "TRN_SLNO desc"
+                dtRooms.DefaultView.Sort = "TRN_SLNO desc"
                 RptView.DataSource = dtRooms
                 RptView.DataBind()
                 _GenFun.RunScript(Me, "SetDatatable();", True)
             End If
         Catch ex As Exception
-            Dim _GenFun As New GenFunction
             _GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
 
@@ -56,11 +54,10 @@ Partial Class DisplaySystem_TVRooms
 #Region "Fill Clinic"
     Private Sub FillClinic()
         Dim _objHospital As New HospitalBLL
-        Dim _HospitalDto As New HospitalDto
+        Dim _HospitalDto As HospitalDto
         Dim objCriteria As New Criteria
         _HospitalDto = _objHospital.Retrieve(objCriteria)(0)
         If (_HospitalDto.CentralHospital = False) Then
-            Dim _Code = Session("HoCode")
             ddlClinic.Enabled = False
 
             Dim dtClinic As DataTable = _objHospital.RetrieveAsDt()
@@ -152,7 +149,6 @@ Partial Class DisplaySystem_TVRooms
             End If
 
         Catch ex As Exception
-            Dim _GenFun As New GenFunction
             _GenFun.RunScript(Me, "ShowError('Error','Error on saving.');", True)
             _GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
@@ -196,7 +192,6 @@ Partial Class DisplaySystem_TVRooms
             End If
 
         Catch ex As Exception
-            Dim _GenFun As New GenFunction
             _GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
     End Sub
@@ -224,7 +219,6 @@ Partial Class DisplaySystem_TVRooms
                 _GenFun.RunScript(Me, "ShowError('Error','Error on deletion');", True)
             End If
         Catch ex As Exception
-            Dim _GenFun As New GenFunction
             _GenFun.RunScript(Me, "ShowError('Warning','" & HttpUtility.JavaScriptStringEncode(ex.Message) & "');", True)
             _GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
